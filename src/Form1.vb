@@ -348,7 +348,7 @@ normalclose:
 
     Sub RemoveAllFirewallBlocks()
         'list all rules, and remove all rules that start with RDPShield
-        Dim fwPolicy2 As INetFwPolicy2 = CType(Activator.CreateInstance(Type.GetTypeFromProgID("HNetCfg.FwPolicy2")), INetFwPolicy2)
+        Dim fwPolicy2 As INetFwPolicy2 = CType(CreateObject("HNetCfg.FwPolicy2"), INetFwPolicy2)
 
         Dim Rule As INetFwRule
 
