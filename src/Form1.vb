@@ -97,6 +97,9 @@ Public Class Form1
 
 
         NotifyIcon1 = New System.Windows.Forms.NotifyIcon(Me.components)
+        ' Mono's NotifyIcon(container) leaves the container empty. Added here, the icon is disposed with
+        ' the form, and quitting does not stall on an icon left in the tray.
+        Me.components.Add(NotifyIcon1)
         NotifyIcon1.Icon = New System.Drawing.Icon(Application.StartupPath & "\shield.ico")
         NotifyIcon1.Text = "Form1 (NotifyIcon example)"
         NotifyIcon1.Visible = True
