@@ -8,6 +8,7 @@ Public Class Form1Tests
     Dim IniPath As String = Application.StartupPath & "/RDPShield.ini"
     Dim MyForm As RDPShield.Form1
     Dim MessageText As String
+    Dim Helper As Timer
 
     Public Sub New()
         File.Delete(IniPath)
@@ -18,6 +19,7 @@ Public Class Form1Tests
     Public Sub Dispose() Implements IDisposable.Dispose
         MyForm.minimize_on_close = False
         MyForm.Dispose()
+        If Helper IsNot Nothing Then Helper.Dispose()
     End Sub
 
     Sub StartForm()
@@ -28,7 +30,7 @@ Public Class Form1Tests
     ' Answers the next message box with Reply and keeps its text in MessageText.
     Sub AnswerNextMessage(Reply As DialogResult)
         MessageText = Nothing
-        Dim Helper As New Timer With {.Interval = 100, .Enabled = True}
+        Helper = New Timer With {.Interval = 100, .Enabled = True}
         AddHandler Helper.Tick, Sub()
                                     For Each OpenForm As Form In Application.OpenForms
                                         If OpenForm.GetType.Name = "MessageBoxForm" Then
@@ -125,24 +127,10 @@ Public Class Form1Tests
         Assert.Equal(FormWindowState.Normal, MyForm.WindowState)
     End Sub
 
-    ' Quit calls Application.Exit, which ends every later message loop of its thread, message
-    ' boxes too; so this test runs on a thread of its own.
+    ' Each Application.Exit of Quit leaves a quit message for this thread. DoEvents takes it, so
+    ' later message boxes still wait for their answer.
     <Fact>
     Sub QuitAsksOnlyWhileTheServiceRuns()
-        Dim Failure As Exception = Nothing
-        Dim QuitThread As New Threading.Thread(Sub()
-                                                   Try
-                                                       QuitAsks()
-                                                   Catch ex As Exception
-                                                       Failure = ex
-                                                   End Try
-                                               End Sub)
-        QuitThread.Start()
-        QuitThread.Join()
-        If Failure IsNot Nothing Then Throw Failure
-    End Sub
-
-    Sub QuitAsks()
         StartForm()
         AnswerNextMessage(DialogResult.No)
         MyForm.mycontextMenu.Items(2).PerformClick()
@@ -151,6 +139,7 @@ Public Class Form1Tests
         AnswerNextMessage(DialogResult.Yes)
         MyForm.mycontextMenu.Items(2).PerformClick()
         Assert.True(MyForm.IsDisposed)
+        Application.DoEvents()
 
         StartForm()
         File.Delete(ServiceController.TableFile)
@@ -158,6 +147,7 @@ Public Class Form1Tests
         MyForm.mycontextMenu.Items(2).PerformClick()
         Assert.Null(MessageText)
         Assert.True(MyForm.IsDisposed)
+        Application.DoEvents()
     End Sub
 
     ' Answering Yes ends the whole process, so only No is tried here.
