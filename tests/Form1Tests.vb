@@ -178,6 +178,16 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Sub AdvertPictureShowsTheHandCursorWhileHovered()
+        StartForm()
+        Dim RaiseMouseEvent = Sub(Name As String) GetType(Control).GetMethod(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(MyForm.PictureBox1, {EventArgs.Empty})
+        RaiseMouseEvent("OnMouseEnter")
+        Assert.Equal(Cursors.Hand, MyForm.Cursor)
+        RaiseMouseEvent("OnMouseLeave")
+        Assert.Equal(Cursors.Default, MyForm.Cursor)
+    End Sub
+
+    <Fact>
     Sub FailedMessageDownloadKeepsTheAdvertText()
         StartForm()
         Assert.Equal("Support RDP Shield and buy your VPS hosting at:", MyForm.RadLabel8.Text)
