@@ -118,7 +118,6 @@ Public Class Form1Tests
 
     <Fact>
     Sub TrayMenuHoldsItsItemsAndSettingsShowsTheHiddenWindow()
-        File.WriteAllLines(IniPath, {"[RDPShield]", "BlockOnFailureNumber=5", "CheckLastMinutesForFailures=30", "BlockForNumMinutes=120"})
         StartForm()
         Assert.Equal({"RDP Shield", "Settings", "Quit", "Uninstall Service"}, MyForm.mycontextMenu.Items.Cast(Of ToolStripItem).Select(Function(Item) Item.Text))
         MyForm.Hide()
