@@ -177,11 +177,18 @@ Public Class Form1
 
             myProcess.StartInfo.FileName = Application.StartupPath & "\installutil.exe"
             myProcess.StartInfo.Arguments = " RDPShieldService.exe"
+            ' RDPShieldService.exe is found next to this program, whatever the current directory.
+            myProcess.StartInfo.WorkingDirectory = Application.StartupPath
             ' The runas verb asks for elevation, and it only works with UseShellExecute True.
             myProcess.StartInfo.Verb = "runas"
             myProcess.StartInfo.UseShellExecute = True
             myProcess.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
-            myProcess.Start()
+            Try
+                myProcess.Start()
+            Catch ex1 As System.ComponentModel.Win32Exception
+                ' The elevation prompt was declined. The next tick asks again.
+                Exit Sub
+            End Try
             ' The install must finish before sc start runs, or the start finds no service.
             myProcess.WaitForExit()
 
@@ -193,7 +200,11 @@ Public Class Form1
             myProcess2.StartInfo.Verb = "runas"
             myProcess2.StartInfo.UseShellExecute = True
             myProcess2.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
-            myProcess2.Start()
+            Try
+                myProcess2.Start()
+            Catch ex1 As System.ComponentModel.Win32Exception
+                Exit Sub
+            End Try
             'now follow as per the usual
             myProcess2.WaitForExit()
             Try
@@ -244,7 +255,12 @@ Public Class Form1
             myProcess.StartInfo.Verb = "runas"
             myProcess.StartInfo.UseShellExecute = True
             myProcess.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
-            myProcess.Start()
+            ' A declined elevation prompt leaves the service as it is; CheckServiceStatus below
+            ' enables the button again.
+            Try
+                myProcess.Start()
+            Catch ex As System.ComponentModel.Win32Exception
+            End Try
 
         End If
         If myService.Status = ServiceProcess.ServiceControllerStatus.Stopped Then
@@ -257,7 +273,10 @@ Public Class Form1
             myProcess.StartInfo.Verb = "runas"
             myProcess.StartInfo.UseShellExecute = True
             myProcess.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
-            myProcess.Start()
+            Try
+                myProcess.Start()
+            Catch ex As System.ComponentModel.Win32Exception
+            End Try
         End If
 
         ' sc is not waited for. The 1 s polling set below picks up the new state.
@@ -285,10 +304,17 @@ Public Class Form1
 
             myProcess.StartInfo.FileName = Application.StartupPath & "\installutil.exe"
             myProcess.StartInfo.Arguments = " /u RDPShieldService.exe"
+            myProcess.StartInfo.WorkingDirectory = Application.StartupPath
             myProcess.StartInfo.Verb = "runas"
             myProcess.StartInfo.UseShellExecute = True
             myProcess.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
-            myProcess.Start()
+            Try
+                myProcess.Start()
+            Catch ex As System.ComponentModel.Win32Exception
+                ' A declined elevation prompt keeps the service, as answering No does.
+                Timer1.Enabled = True
+                Exit Sub
+            End Try
             ' Firewall rules are cleared because no service will be left to manage them.
             RemoveAllFirewallBlocks()
 

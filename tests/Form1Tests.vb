@@ -6,6 +6,7 @@ Public Class Form1Tests
     Implements IDisposable
 
     Dim IniPath As String = Application.StartupPath & "/RDPShield.ini"
+    Dim InstallUtilPath As String = Application.StartupPath & "/installutil.exe"
     Dim MyForm As RDPShield.Form1
     Dim MessageText As String
     Dim Helper As Timer
@@ -14,6 +15,8 @@ Public Class Form1Tests
         File.Delete(IniPath)
         File.Delete(ServiceController.TableFile)
         File.Delete(FwPolicy2.RulesFile)
+        ' An empty file stands for the service program, which is not part of this project.
+        File.WriteAllText(Application.StartupPath & "/RDPShieldService.exe", "")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -41,6 +44,16 @@ Public Class Form1Tests
                                         End If
                                     Next
                                 End Sub
+    End Sub
+
+    ' Runs Action while Program cannot be started, as when its elevation prompt is declined.
+    Sub WhileMissing(Program As String, Action As Action)
+        File.Move(Program, Program & ".off")
+        Try
+            Action()
+        Finally
+            File.Move(Program & ".off", Program)
+        End Try
     End Sub
 
     Function ServiceStatus() As String
@@ -79,10 +92,18 @@ Public Class Form1Tests
 
     <Fact>
     Sub StartInstallsAndStartsAMissingService()
+        ' The program may be started from any folder.
+        Environment.CurrentDirectory = Path.GetTempPath()
         StartForm()
         Assert.Equal("Running", ServiceStatus())
         Assert.Equal("Running", MyForm.lblStatus.Text)
         Assert.Equal("Stop RDPShield", MyForm.btnStop.Text)
+
+        File.Delete(ServiceController.TableFile)
+        WhileMissing(InstallUtilPath, AddressOf MyForm.CheckServiceStatus)
+        Assert.Equal("Not installed", ServiceStatus())
+        MyForm.CheckServiceStatus()
+        Assert.Equal("Running", ServiceStatus())
     End Sub
 
     <Fact>
@@ -96,6 +117,11 @@ Public Class Form1Tests
 
         MyForm.btnStop.PerformClick()
         Assert.True(Threading.SpinWait.SpinUntil(Function() ServiceStatus() = "Running", 10000))
+
+        MyForm.CheckServiceStatus()
+        WhileMissing("/windows/system32/sc.exe", AddressOf MyForm.btnStop.PerformClick)
+        Assert.True(MyForm.btnStop.Enabled)
+        Assert.Equal("Running", ServiceStatus())
     End Sub
 
     <Fact>
@@ -149,15 +175,20 @@ Public Class Form1Tests
         Application.DoEvents()
     End Sub
 
-    ' Answering Yes ends the whole process, so only No is tried here.
+    ' Answering Yes ends the whole process, so Yes is tried only with the uninstall declined.
     <Fact>
-    Sub UninstallAnsweredNoKeepsTheServiceAndTheTimer()
+    Sub UninstallAnsweredNoOrDeclinedKeepsTheServiceAndTheTimer()
         StartForm()
         AnswerNextMessage(DialogResult.No)
         MyForm.mycontextMenu.Items(3).PerformClick()
         Assert.NotNull(MessageText)
         Assert.True(MyForm.Timer1.Enabled)
         Assert.Equal("Running", ServiceStatus())
+
+        AnswerNextMessage(DialogResult.Yes)
+        WhileMissing(InstallUtilPath, AddressOf MyForm.mycontextMenu.Items(3).PerformClick)
+        Assert.True(MyForm.Timer1.Enabled)
+        Assert.False(MyForm.IsDisposed)
     End Sub
 
     <Fact>

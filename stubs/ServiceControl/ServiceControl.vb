@@ -50,10 +50,15 @@ End Namespace
 Module ServiceControl
 
     ' installutil.exe NAME.exe installs service NAME stopped, installutil.exe /u NAME.exe removes it;
-    ' sc.exe start NAME and sc.exe stop NAME set the status of an installed service.
+    ' sc.exe start NAME and sc.exe stop NAME set the status of an installed service. installutil.exe
+    ' looks for NAME.exe in its working directory and fails when it is not there.
     Function Main(Args As String()) As Integer
         Dim Table = ServiceController.ReadTable()
         Dim Name = Path.GetFileNameWithoutExtension(Args(Args.Length - 1))
+        If Args(0) <> "start" And Args(0) <> "stop" And Not File.Exists(Args(Args.Length - 1)) Then
+            Console.Error.WriteLine("Cannot find the service program " & Path.GetFullPath(Args(Args.Length - 1)) & ".")
+            Return 1
+        End If
         Select Case Args(0)
             Case "start", "stop"
                 If Not Table.ContainsKey(Name) Then
