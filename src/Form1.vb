@@ -28,11 +28,12 @@ Public Class Form1
 
 
     ''' <summary>
-    ''' While minimize_on_close is True, closing only hides the form to the tray. Quit and Uninstall
-    ''' set it False before calling Close so the form can really close.
+    ''' While minimize_on_close is True, closing only hides the form to the tray, except when Windows
+    ''' shuts down or the user logs off. Quit and Uninstall set it False before calling Close so the
+    ''' form can really close.
     ''' </summary>
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        If minimize_on_close = True Then
+        If minimize_on_close = True And e.CloseReason <> CloseReason.WindowsShutDown Then
             e.Cancel = True
             Me.Hide()
             Me.WindowState = FormWindowState.Minimized
@@ -126,7 +127,8 @@ Public Class Form1
             BlockOnFailureNumber = myIniFile.IniReadValue("RDPShield", "BlockOnFailureNumber")
             CheckLastMinutesForFailures = myIniFile.IniReadValue("RDPShield", "CheckLastMinutesForFailures")
             BlockForNumMinutes = myIniFile.IniReadValue("RDPShield", "BlockForNumMinutes")
-            Me.Hide()
+            ' Load runs while the form is being shown, so the Hide is posted to run after the Show.
+            Me.BeginInvoke(New MethodInvoker(AddressOf Me.Hide))
             Me.WindowState = FormWindowState.Minimized
         Else
             'ini file does not exist, create it!
