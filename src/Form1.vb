@@ -162,7 +162,7 @@ Public Class Form1
         ' every 360 minutes. While the timer polls at 1 s it comes much sooner.
         CheckRDPText = CheckRDPText + 1
 
-        If CheckRDPText >= (360) Then
+        If CheckRDPText >= 360 Then
             CheckRDPText = 0
             CheckNewMessageText()
         End If
